@@ -295,7 +295,7 @@ Public Class mFrmSK5121
             .CntHP.mcntHP_Init()
 
             .CntHP.mcntHP_NAME(0) = gHeaderTitle
-            .CntHP.mcntHP_NAME(1) = gstrName '名称
+            .CntHP.mcntHP_NAME(1) = gstrIni名称 '名称
             .CntHP.mcntHP_NAME(2) = gstrVER   'Version
             .CntHP.mcntHP_NAME(3) = "店舗番号:"
             .CntHP.mcntHP_NAME(4) = Format(gintIni店舗, "####0")  '店舗

@@ -13,7 +13,7 @@ Imports Mono.Data.Sqlite
 Public Class TestHost
 
     Public Shared ReadOnly Dir As String = Application.StartupPath
-    Private Shared mstrIniTemplate As String = File.ReadAllText(Path.Combine(Dir, "INI", "初期設定.xml"), Text.Encoding.GetEncoding("Shift_JIS"))
+    Private Shared mstrIniTemplate As String
 
     Private ReadOnly mSteps As New Queue(Of KeyValuePair(Of Func(Of Boolean), Action))
     Private mError As Exception
@@ -48,6 +48,7 @@ Public Class TestHost
     ''' <summary>Settings of the terminal pointing at the database; the definition file is removed.</summary>
     Public Shared Sub WriteSettings(ByVal strDb As String, Optional ByVal strFolder As String = Nothing)
         strFolder = If(strFolder, Dir)
+        mstrIniTemplate = If(mstrIniTemplate, File.ReadAllText(Path.Combine(Dir, "INI", "初期設定.xml"), Text.Encoding.GetEncoding("Shift_JIS")))
         Directory.CreateDirectory(Path.Combine(strFolder, "INI"))
         File.WriteAllText(Path.Combine(strFolder, "INI", "初期設定.xml"),
                           mstrIniTemplate.Replace("Data Source=SK5121.db", "Data Source=" & strDb),
@@ -95,6 +96,7 @@ Public Class TestHost
     Public Sub Run(Optional ByVal intSeconds As Integer = 60)
         ResetProgram()
         Dim thr As New Thread(Sub()
+                                  Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
                                   mTimer = New System.Windows.Forms.Timer With {.Interval = 100}
                                   AddHandler mTimer.Tick, AddressOf Tick
                                   mTimer.Start()

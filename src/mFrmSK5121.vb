@@ -416,6 +416,8 @@ Public Class mFrmSK5121
         ' ShowDialog blocks until the range dialog closes. Closing this host form afterwards ends
         ' the application.
         gFrmプリント範囲.ShowDialog()
+        ' Mono ignores Close on a disabled form, so the host is enabled before it closes.
+        Me.Enabled = True
         Me.Close()
 
     End Sub

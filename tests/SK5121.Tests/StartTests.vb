@@ -61,9 +61,10 @@ Public Class StartTests
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(strFolder, "SK5121.Tests.exe") & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Using prc As Process = Process.Start(psi)
-            Dim strOut As String = prc.StandardOutput.ReadToEnd()
-            Assert.True(prc.WaitForExit(60000))
-            Return strOut
+            Dim blnEnded As Boolean = prc.WaitForExit(60000)
+            If Not blnEnded Then prc.Kill()
+            Assert.True(blnEnded, "the program did not end")
+            Return prc.StandardOutput.ReadToEnd()
         End Using
     End Function
 

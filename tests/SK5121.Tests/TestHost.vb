@@ -51,7 +51,7 @@ Public Class TestHost
         mstrIniTemplate = If(mstrIniTemplate, File.ReadAllText(Path.Combine(Dir, "INI", "初期設定.xml"), Text.Encoding.GetEncoding("Shift_JIS")))
         Directory.CreateDirectory(Path.Combine(strFolder, "INI"))
         File.WriteAllText(Path.Combine(strFolder, "INI", "初期設定.xml"),
-                          mstrIniTemplate.Replace("Data Source=SK5121.db", "Data Source=" & strDb),
+                          Text.RegularExpressions.Regex.Replace(mstrIniTemplate, "<Xmlオラクル>.*</Xmlオラクル>", "<Xmlオラクル>Data Source=" & strDb & "</Xmlオラクル>"),
                           Text.Encoding.GetEncoding("Shift_JIS"))
         File.Delete(Path.Combine(strFolder, "INI", "SK5121_ﾊﾞｲﾔｰ別SKU分析.xml"))
     End Sub
@@ -111,7 +111,8 @@ Public Class TestHost
         thr.Start()
         Dim blnEnded As Boolean = thr.Join(intSeconds * 1000)
         If Not blnEnded Then
-            mError = If(mError, New TimeoutException("program still running, steps left: " & mSteps.Count))
+            mError = If(mError, New TimeoutException("program still running, steps left: " & mSteps.Count & " forms: " &
+                                                       String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & "/" & f.Visible))))
             thr.Abort()
             thr.Join(5000)
         End If

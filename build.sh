@@ -21,7 +21,7 @@ case "$mode" in
   test)
     dotnet build tests/SK5121.Tests/SK5121.Tests.vbproj -nologo -v q -c Debug
     out=tests/SK5121.Tests/bin/Debug/net48
-    runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48)
+    runner="$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48"
     cp "$runner"/xunit.* "$out"/
     cd "$out"
     timeout 1800 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe SK5121.Tests.exe -parallel none -noshadow "${@:2}"

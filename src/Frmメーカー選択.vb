@@ -2,10 +2,10 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' メーカー選択 -- SKELETON: declarations only
+''' メーカー選択：メーカーマスター（gobjMaker）から選ぶ。
 ''' </summary>
 Public Class Frmメーカー選択
-    Inherits System.Windows.Forms.Form
+    Inherits Frm一覧選択
 
     Public Structure udtmaker_SET
         Public blnSEL As Boolean
@@ -13,5 +13,23 @@ Public Class Frmメーカー選択
     End Structure
     Public mintmaker_Max As Integer
     Public mudtmaker_SET(0) As udtmaker_SET
+
+    Public Sub New()
+        MyBase.New("メーカー選択")
+    End Sub
+
+    Protected Overrides Function FncList() As DataTable
+        Return FncMaster(gobjMaker)
+    End Function
+
+    Protected Overrides Sub subSet(ByVal blnSel() As Boolean)
+        Dim intI As Integer
+        mintmaker_Max = blnSel.Length
+        ReDim mudtmaker_SET(Math.Max(mintmaker_Max - 1, 0))
+        For intI = 0 To mintmaker_Max - 1
+            mudtmaker_SET(intI).blnSEL = blnSel(intI)
+            mudtmaker_SET(intI).intCd = mdtb.Rows(intI)(mstrCd)
+        Next
+    End Sub
 
 End Class

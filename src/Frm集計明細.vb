@@ -102,6 +102,7 @@ Partial Public Class Frm集計明細
         Try
             Dim strSQL As String = FncSQL作成(dtb)
             Dim cmd As OracleCommand = mcmd
+            Dim ctx As SynchronizationContext = SynchronizationContext.Current
             Dim thr As New Thread(Sub()
                                       Dim ex As Exception = Nothing
                                       Try
@@ -109,7 +110,7 @@ Partial Public Class Frm集計明細
                                       Catch exQuery As Exception
                                           ex = exQuery
                                       End Try
-                                      BeginInvoke(New Action(Sub() sub終了(intRun, dtb, ex)))
+                                      ctx.Post(Sub(o) sub終了(intRun, dtb, ex), Nothing)
                                   End Sub)
             thr.IsBackground = True
             thr.Start()

@@ -40,6 +40,7 @@ Public Class AggregationTests
                 add("IDOTZ", s, 20261110, j, {7, 8, 9, 10, 12}((s + j) Mod 5), If(j = 2, -1, 2) * s)
                 If j = 4 Then Continue For
                 add("URTZM", s, 20261118, j, 0, s + j)    '日次
+                If s = 1 And j = 1 Then add("URTZM", s, 20261118, j, 0, 5)
                 add("URTZM", s, 20261116, j, 0, j)        '週 (11/15–11/21)
                 add("URTZM", s, 20261102, j, 0, 2)        '月次 (締日 20: 10/21–11/20)
                 add("URTZM", s, 20261019, j, 0, 1)        '前の締め月
@@ -75,10 +76,11 @@ Public Class AggregationTests
     ''' What a buyer's row must hold, from the rows: sales within [dS, dE], purchases and stock up to
     ''' dE, and the rates by the program's rules (intDays: days of the period for the turnover).
     ''' </summary>
-    Private Shared Function Expect(ByVal lngBuyer As Long, ByVal lngStores() As Long, ByVal ok As Func(Of Integer, Boolean),
-                                   ByVal dS As Long, ByVal dE As Long, ByVal intDays As Integer) As Dictionary(Of String, Decimal)
-        Dim rs = Rows.Where(Function(r) lngStores.Contains(r.S) AndAlso r.D <= dE AndAlso
-                                Enumerable.Range(0, 4).Any(Function(p) Prod(p, 0) = r.J AndAlso Prod(p, 3) = lngBuyer AndAlso ok(p))).ToList()
+    Private Shared Function Expect(ByVal lngBuyers() As Long, ByVal dS As Long, ByVal dE As Long, ByVal intDays As Integer,
+                                   Optional ByVal ok As Func(Of Integer, Boolean) = Nothing) As Dictionary(Of String, Decimal)
+        ' stores 1 and 2, department 1
+        Dim rs = Rows.Where(Function(r) r.S <= 2 AndAlso r.D <= dE AndAlso Enumerable.Range(0, 4).Any(
+            Function(p) Prod(p, 0) = r.J AndAlso Prod(p, 1) = 1 AndAlso lngBuyers.Contains(Prod(p, 3)) AndAlso (ok Is Nothing OrElse ok(p)))).ToList()
         Dim u = rs.Where(Function(r) r.T = "URTZM" AndAlso r.D >= dS).ToList()
         Dim si = rs.Where(Function(r) r.T = "SITZM").ToList()
         Dim z = rs.Where(Function(r) r.T <> "URTZM").Concat(rs.Where(Function(r) r.T = "URTZM").Select(Function(r) New Mv With {.S = r.S, .J = r.J, .Q = -r.Q})).ToList()
@@ -101,6 +103,82 @@ Public Class AggregationTests
         For Each kv In e
             Assert.True(Math.Abs(kv.Value - CDec(row(kv.Key))) < 0.0001D, String.Format("{0} {1}: {2} <> {3}", row("TANTO"), kv.Key, kv.Value, row(kv.Key)))
         Next
+    End Sub
+
+Shared DebugTimer As Threading.Timer
+#Region " steps "
+    ''' <summary>Starts on a new database: stores 1 and 2 in the picker that opens, the base date, department 1.</summary>
+    Private Shared Function Begin(ByVal strDate As String) As TestHost
+        TestHost.WriteSettings(Db())
+        Dim host As New TestHost
+        DebugTimer = New Threading.Timer(Sub(o) Console.Error.WriteLine("DBG " & String.Join(" | ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Visible))), Nothing, 1000, 2000)
+        host.Step_(Function() TestHost.Shown(Of Frm店舗選択)() IsNot Nothing, Sub() Pick(TestHost.Shown(Of Frm店舗選択)(), 0, 1))
+        host.Step_(AddressOf Ready, Sub()
+                                        gFrmプリント範囲.txt日付From.Text = strDate
+                                        gFrmプリント範囲.Controls.OfType(Of Button)().First(Function(b) CInt(b.Tag) = 102).PerformClick()
+                                    End Sub)
+        host.Step_(Function() TestHost.Shown(Of Frm部門選択)() IsNot Nothing, Sub() Pick(TestHost.Shown(Of Frm部門選択)(), 0))
+        Return host
+    End Function
+
+    Private Shared Sub Pick(ByVal frm As Form, ByVal ParamArray intIdx() As Integer)
+        For Each intI As Integer In intIdx
+            frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(intI, True)
+        Next
+        frm.Controls.OfType(Of Button)().First(Function(b) b.Text = "ＯＫ").PerformClick()
+    End Sub
+
+    ''' <summary>The range dialog is the top visible form.</summary>
+    Private Shared Function Ready() As Boolean
+        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible) Is gFrmプリント範囲
+    End Function
+
+    ''' <summary>F12 after setup; check runs in the result view, which F1 then closes.</summary>
+    Private Shared Sub F12(ByVal host As TestHost, ByVal setup As Action, ByVal check As Action)
+        host.Step_(AddressOf Ready, Sub()
+                                        setup()
+                                        TestHost.PressKey(gFrmプリント範囲, Keys.F12)
+                                    End Sub)
+        host.Step_(Function() TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)() IsNot Nothing, Sub()
+                                                                                    check()
+                                                                                    TestHost.PressKey(TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)(), Keys.F1)
+                                                                                End Sub)
+    End Sub
+
+    Private Shared Sub Finish(ByVal host As TestHost)
+        host.Step_(AddressOf Ready, Sub() TestHost.PressKey(gFrmプリント範囲, Keys.F1))
+        host.Run(40)
+    End Sub
+
+    Private Shared Function Buyers() As Long()
+        Return gdtbMain.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r("TANTO"))).ToArray()
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub F12_DailyRowsAndRatesMatchTheTablesAndASecondRunShowsOnlyItsOwnResult()
+        Dim host As TestHost = Begin("2026/11/18")
+        F12(host, Sub()
+                  End Sub,
+            Sub()
+                Assert.Equal({12L, 11L}, Buyers())
+                For Each r As DataRow In gdtbMain.Rows
+                    AssertRow(Expect({CLng(r("TANTO"))}, 20261118, 20261118, 1), r)
+                Next
+                AssertRow(Expect({11L, 12L}, 20261118, 20261118, 1), gdtbTotal.Rows.Find(9999999999999))
+                Assert.Equal("合計", gdtbTotal.Rows(0)("TNM"))
+            End Sub)
+        ' buyer 11 only
+        F12(host, Sub()
+                      gFrmプリント範囲.txt担当者From.Text = "11"
+                      gFrmプリント範囲.txt担当者To.Text = "11"
+                  End Sub,
+            Sub()
+                Assert.Equal({11L}, Buyers())
+                AssertRow(Expect({11L}, 20261118, 20261118, 1), gdtbMain.Rows(0))
+                AssertRow(Expect({11L}, 20261118, 20261118, 1), gdtbTotal.Rows(0))
+            End Sub)
+        Finish(host)
     End Sub
 
     <Fact>

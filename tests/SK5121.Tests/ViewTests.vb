@@ -1,0 +1,84 @@
+Option Strict Off
+Imports System.Reflection
+
+''' <summary>The result view: the grid of each run, F8 ＣＳＶ through the real file dialog.</summary>
+Public Class ViewTests
+
+    ' Store 1, department 1: buyer 11 sells 3, buyer 12 sells 5 on 2026-11-18; purchases 11-05; stock 10-31.
+    Private Const Rows As String =
+        "INSERT INTO SYSTM VALUES (1, 4, 31); INSERT INTO TENPO VALUES (1, 1, '本店', 1); INSERT INTO BUMON VALUES (1, 1, 'トップス');" &
+        "INSERT INTO TANTO VALUES (1, 11, '佐藤'); INSERT INTO TANTO VALUES (1, 12, '鈴木');" &
+        "INSERT INTO SYOHN VALUES (1, 1, '品1', 1, 1, 1, 1, 11, 20261001); INSERT INTO SYOHN VALUES (1, 2, '品2', 1, 1, 1, 1, 12, 20261001);" &
+        "INSERT INTO URTZM VALUES (1, 20261118, 1, 3, 1800, 3000, 2800, 200); INSERT INTO URTZM VALUES (1, 20261118, 2, 5, 2500, 5000, 5000, 0);" &
+        "INSERT INTO SITZM VALUES (1, 20261105, 1, 10, 6000, 10000); INSERT INTO SITZM VALUES (1, 20261105, 2, 8, 4000, 8000);" &
+        "INSERT INTO ZAITZ VALUES (1, 20261031, 2, 1, 500, 1000);"
+
+    Private Shared Function View() As Frmﾊﾞｲﾔｰ別SKU分析
+        Return TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)()
+    End Function
+
+    ''' <summary>The form of the SaveFileDialog that is shown.</summary>
+    Private Shared Function Dialog() As Form
+        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+    End Function
+
+    ''' <summary>Types a name into the dialog's file-name box and clicks Save.</summary>
+    Private Shared Sub SaveAs(ByVal strName As String)
+        Dialog().Controls.OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strName
+        CType(Dialog().AcceptButton, Button).PerformClick()
+    End Sub
+
+    Private Shared Function Msg() As String
+        Return View().CntFP.Controls.OfType(Of Label)().First().Text
+    End Function
+
+    ''' <summary>Presses a key after the step, so that a dialog it opens lets the steps run.</summary>
+    Private Shared Sub Press(ByVal frm As Form, ByVal key As Keys)
+        frm.BeginInvoke(Sub() TestHost.PressKey(frm, key))
+    End Sub
+
+    ''' <summary>Stores picked, base date 2026/11/18, all departments, buyers strFrom–strTo, then F12.</summary>
+    Private Shared Sub F12(ByVal host As TestHost, ByVal strFrom As String, ByVal strTo As String)
+        host.Step_(Function() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Visible) Is gFrmプリント範囲,
+                   Sub()
+                       gFrmプリント範囲.txt日付From.Text = "2026/11/18"
+                       gFrmプリント範囲.txt担当者From.Text = strFrom
+                       gFrmプリント範囲.txt担当者To.Text = strTo
+                       Press(gFrmプリント範囲, Keys.F12)
+                   End Sub)
+    End Sub
+
+    Private Shared Function Grid(ByVal dgv As DataGridView) As String
+        Return String.Join("|", dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).FormattedValue & " " & r.Cells(1).FormattedValue & " " & r.Cells(2).FormattedValue))
+    End Function
+
+    Private Shared Sub Start(ByVal host As TestHost)
+        PanelTests.PickAllStores(host)
+        host.Step_(Function() True, Sub() gFrmプリント範囲.BeginInvoke(Sub() gFrmプリント範囲.Controls.OfType(Of Button)().Single(Function(b) CInt(b.Tag) = 102).PerformClick()))
+        PanelTests.PickAll(Of Frm部門選択)(host)
+    End Sub
+
+    <Fact>
+    Public Sub SecondF12WithOtherConditionsShowsItsOwnRows()
+        TestHost.WriteSettings(TestHost.MakeDatabase(Rows))
+        Dim host As New TestHost
+        Start(host)
+        F12(host, "0", "99999")
+        host.Step_(Function() View() IsNot Nothing,
+                   Sub()
+                       Assert.Equal("12 鈴木 5|11 佐藤 3", Grid(View().dgvMAIN))
+                       Assert.Equal(" 合計 8", Grid(View().dgvTotal))
+                       Press(View(), Keys.F1)
+                   End Sub)
+        F12(host, "11", "11")
+        host.Step_(Function() View() IsNot Nothing,
+                   Sub()
+                       Assert.Equal("11 佐藤 3", Grid(View().dgvMAIN))
+                       Assert.Equal(" 合計 3", Grid(View().dgvTotal))
+                       Press(View(), Keys.F1)
+                   End Sub)
+        host.Step_(Function() View() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))
+        host.Run()
+    End Sub
+
+End Class

@@ -109,7 +109,6 @@ Partial Class Frmプリント範囲
         Me.Controls.Add(Me.grp1)
         Me.Controls.Add(Me.grp2)
         Me.Controls.Add(Me.grp3)
-        Me.Font = New System.Drawing.Font("IPAGothic", 10.0!)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.KeyPreview = True

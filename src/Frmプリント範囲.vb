@@ -65,6 +65,7 @@ Public Class Frmプリント範囲
         For intI = 1 To 4
             mlbl選択(intI) = New Label With {.AutoSize = False, .Size = lbl店舗NmFrom.Size, .TextAlign = ContentAlignment.MiddleLeft}
         Next
+        ' 担当者は設定の値から（F13 で替え、終了時に呼び出し元が書き戻す）
         glngIni担当者 = ModSK5121A_Main.glngIni担当者
         For intI = 1 To 23
             sub項目作成(intI)
@@ -312,6 +313,7 @@ Public Class Frmプリント範囲
 #End Region
 
 #Region " ファンクションキー "
+    ''' <summary>Fkey(1～24) をキーパネルへ。(0) はパネル全体で、呼び出し元が決める。</summary>
     Public Sub subFkey_Function()
         Dim intI As Integer
         For intI = 1 To 24
@@ -348,7 +350,7 @@ Public Class Frmプリント範囲
 
     ''' <summary>担当者コードを聞き、担当者マスターにあれば担当者を替える。</summary>
     Private Sub sub担当者()
-        Dim frmIn As New Form With {.Name = "frm担当者", .Text = "担当者", .Font = Me.Font, .ClientSize = New Size(300, 90),
+        Dim frmIn As New Form With {.Name = "frm担当者", .Text = "担当者", .ClientSize = New Size(300, 90),
             .FormBorderStyle = FormBorderStyle.FixedDialog, .MaximizeBox = False, .MinimizeBox = False,
             .ShowInTaskbar = False, .StartPosition = FormStartPosition.CenterParent}
         Dim txtCd As New NnsTextBox.NnsTextBox With {.MaxByte = 5, .Location = New Point(130, 12), .Width = 80}

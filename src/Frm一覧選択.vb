@@ -19,7 +19,6 @@ Public Class Frm一覧選択
 
     Public Sub New(ByVal strTitle As String)
         Me.Text = strTitle
-        Me.Font = New Font("IPAGothic", 10)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

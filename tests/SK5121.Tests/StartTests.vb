@@ -16,6 +16,7 @@ Public Class StartTests
         Dim strDef As String = Path.Combine(TestHost.Dir, "INI", "SK5121_ﾊﾞｲﾔｰ別SKU分析.xml")
         Dim strTitle As String = ""
         Dim host As New TestHost
+        host.Step_(Function() TestHost.Shown(Of Frm店舗選択)() IsNot Nothing, Sub() TestHost.Shown(Of Frm店舗選択)().Close())
         host.Step_(Function() TestHost.Shown(Of Frmプリント範囲)() IsNot Nothing,
                    Sub()
                        strTitle = gFrmプリント範囲.Text
@@ -41,6 +42,7 @@ Public Class StartTests
         Dim sjis As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
         File.WriteAllText(strDef, File.ReadAllText(strDef, sjis).Replace("バイヤー別ＳＫＵ分析", "テスト分析"), sjis)
         host = New TestHost
+        host.Step_(Function() TestHost.Shown(Of Frm店舗選択)() IsNot Nothing, Sub() TestHost.Shown(Of Frm店舗選択)().Close())
         host.Step_(Function() TestHost.Shown(Of Frmプリント範囲)() IsNot Nothing,
                    Sub()
                        strTitle = gFrmプリント範囲.Text

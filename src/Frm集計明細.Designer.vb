@@ -16,9 +16,12 @@ Partial Class Frm集計明細
     End Sub
 
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
         Me.lblMsg = New System.Windows.Forms.Label
         Me.btn中止 = New System.Windows.Forms.Button
+        Me.tmr集計 = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
+        Me.tmr集計.Interval = 50
         Me.lblMsg.Location = New System.Drawing.Point(12, 12)
         Me.lblMsg.Size = New System.Drawing.Size(376, 40)
         Me.lblMsg.Name = "lblMsg"
@@ -40,4 +43,5 @@ Partial Class Frm集計明細
 
     Friend WithEvents lblMsg As System.Windows.Forms.Label
     Friend WithEvents btn中止 As System.Windows.Forms.Button
+    Friend WithEvents tmr集計 As System.Windows.Forms.Timer
 End Class

@@ -75,7 +75,8 @@ Partial Public Class Frm集計明細
     Private Shared ReadOnly mstr明細Col() As String = {"KOSU", "DKEI", "UKEI", "URKEI", "NEBIK", "TANTO"}
 #End Region
 
-    Private mintRun As Integer                  '実行の番号 (中止した実行の結果は捨てる)
+    Private mintRun As Integer                  '表示の番号 (中止した実行の結果は捨てる)
+    Private mobj結果 As Object()                '別スレッドの結果 {番号, 表, 例外}
     Private mcmd As OracleCommand
     Private mlstPrm As List(Of String)
 
@@ -93,16 +94,18 @@ Partial Public Class Frm集計明細
     End Sub
 
 #Region " 実行 "
+    ''' <summary>Each showing: a new table, the SQL, the query on a thread of its own; the timer waits for it.</summary>
     Private Sub Frm集計明細_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         If Not Visible Then Return
         gblnCancel = False
         gudtOutTable_1 = New DataTable
+        mintRun += 1
+        mobj結果 = Nothing
+        Dim intRun As Integer = mintRun
         Dim dtb As New DataTable
-        Dim intRun As Integer = Interlocked.Increment(mintRun)
         Try
-            Dim strSQL As String = FncSQL作成(dtb)
+            subSQL作成(dtb)
             Dim cmd As OracleCommand = mcmd
-            Dim ctx As SynchronizationContext = SynchronizationContext.Current
             Dim thr As New Thread(Sub()
                                       Dim ex As Exception = Nothing
                                       Try
@@ -110,28 +113,34 @@ Partial Public Class Frm集計明細
                                       Catch exQuery As Exception
                                           ex = exQuery
                                       End Try
-                                      ctx.Post(Sub(o) sub終了(intRun, dtb, ex), Nothing)
+                                      If intRun = mintRun Then mobj結果 = New Object() {intRun, dtb, ex}
                                   End Sub)
             thr.IsBackground = True
             thr.Start()
         Catch ex As Exception
-            BeginInvoke(New Action(Sub() sub終了(intRun, dtb, ex)))
+            mobj結果 = New Object() {intRun, dtb, ex}
         End Try
+        tmr集計.Start()
     End Sub
 
-    Private Sub sub終了(ByVal intRun As Integer, ByVal dtb As DataTable, ByVal ex As Exception)
-        If intRun <> mintRun OrElse Not Visible Then Return
-        If ex Is Nothing Then
-            gudtOutTable_1 = dtb
+    ''' <summary>When the query of this showing is done: its table (or gblnCancel on an error), then close.</summary>
+    Private Sub tmr集計_Tick(sender As Object, e As EventArgs) Handles tmr集計.Tick
+        Dim obj() As Object = mobj結果
+        If obj Is Nothing OrElse obj(0) <> mintRun Then Return
+        tmr集計.Stop()
+        If obj(2) Is Nothing Then
+            gudtOutTable_1 = obj(1)
         Else
             gblnCancel = True
-            MsgBox(ex.Message)
+            MsgBox(obj(2).Message)
         End If
         Close()
     End Sub
 
+    ''' <summary>中止: the running query's result is dropped.</summary>
     Private Sub btn中止_Click(sender As Object, e As EventArgs) Handles btn中止.Click
-        Interlocked.Increment(mintRun)
+        tmr集計.Stop()
+        mintRun += 1
         gblnCancel = True
         Close()
     End Sub
@@ -141,9 +150,9 @@ Partial Public Class Frm集計明細
     ''' <summary>
     ''' One SELECT per fetched item, joined with SYOHN on (TENPO, JAN), each giving the group keys and
     ''' every output column (0 for the other items'), added up per group. Makes mcmd, the columns
-    ''' of dtb (G keys Int64, amounts Decimal) and mstrSQL_Where; returns the SQL.
+    ''' of dtb (G keys Int64, amounts Decimal) and mstrSQL_Where.
     ''' </summary>
-    Private Function FncSQL作成(ByVal dtb As DataTable) As String
+    Private Sub subSQL作成(ByVal dtb As DataTable)
         mcmd = New OracleCommand("", gcnnMate)
         mlstPrm = New List(Of String)
 
@@ -242,8 +251,7 @@ Partial Public Class Frm集計明細
         If strGOut <> "" Then strSQL &= " GROUP BY " & strGOut.Substring(2) & " ORDER BY " & strGOut.Substring(2)
         mcmd.CommandText = strSQL
         lblMsg.Text = strJp & "を集計しています。"
-        Return strSQL
-    End Function
+    End Sub
 
     ''' <summary>The column of the table for a 明細, or "0" where the table has none.</summary>
     Private Shared Function FncExp(ByVal strTbl As String, ByVal intM As Integer) As String

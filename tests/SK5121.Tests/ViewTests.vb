@@ -67,14 +67,14 @@ Public Class ViewTests
         host.Step_(Function() View() IsNot Nothing,
                    Sub()
                        Assert.Equal("12 鈴木 5|11 佐藤 3", Grid(View().dgvMAIN))
-                       Assert.Equal(" 合計 8", Grid(View().dgvTotal))
+                       Assert.Equal("合計 8 7,800", Grid(View().dgvTotal))
                        Press(View(), Keys.F1)
                    End Sub)
         F12(host, "11", "11")
         host.Step_(Function() View() IsNot Nothing,
                    Sub()
                        Assert.Equal("11 佐藤 3", Grid(View().dgvMAIN))
-                       Assert.Equal(" 合計 3", Grid(View().dgvTotal))
+                       Assert.Equal("合計 3 2,800", Grid(View().dgvTotal))
                        Press(View(), Keys.F1)
                    End Sub)
         host.Step_(Function() View() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))

@@ -200,8 +200,6 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
 
             Case FＣＳＶ
                 subCSVアイテム書出処理()
-                CntFP.mcntFPstrMsg = ""
-                CntFP.cntsubFP_Disp(F印刷)
 
         End Select
         dgvMAIN.Focus()

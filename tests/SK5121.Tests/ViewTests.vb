@@ -81,4 +81,58 @@ Public Class ViewTests
         host.Run()
     End Sub
 
+    <Fact>
+    Public Sub F8_WritesCsvAndKeepsFolder_CancelWrongNameAndUnwritableShowTheirMessages()
+        TestHost.WriteSettings(TestHost.MakeDatabase(Rows))
+        Dim strDir As String = Path.Combine(Path.GetTempPath(), "sk5121_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strDir)
+        Dim strFile As String = Path.Combine(strDir, "buyer.csv")
+        Dim host As New TestHost
+        Start(host)
+        F12(host, "0", "99999")
+        Dim Answer = Sub(ans As Action(Of FileDialog), strMsg As String)
+                         host.Step_(Function() View() IsNot Nothing AndAlso Dialog() Is Nothing, Sub() Press(View(), Keys.F8))
+                         host.Step_(Function() Dialog() IsNot Nothing, Sub() ans(Dialog().GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog())))
+                         host.Step_(Function() Dialog() Is Nothing AndAlso TestHost.MessageBoxShown() Is Nothing, Sub() Assert.Equal(strMsg, Msg()))
+                     End Sub
+        Answer(Sub(dlg)
+                   Assert.Equal("バイヤー別ＳＫＵ分析_SK5121.csv", dlg.FileName)
+                   SaveAs(strFile)
+               End Sub, "ＣＳＶ書き出しが終了しました。")
+        Answer(Sub(dlg)
+                   Assert.Equal(strDir, dlg.InitialDirectory)
+                   CType(Dialog().CancelButton, Button).PerformClick()
+               End Sub, "キャンセルしました。")
+        Answer(Sub(dlg) SaveAs(Path.Combine(strDir, "wrong.txt")), "ＣＳＶファイル名が正しくありません。（拡張子 .csv）")
+        host.Step_(Function() View() IsNot Nothing AndAlso Dialog() Is Nothing, Sub() Press(View(), Keys.F8))
+        host.Step_(Function() Dialog() IsNot Nothing, Sub() SaveAs("/proc/sk5121.csv"))
+        host.Step_(Function() TestHost.MessageBoxShown() IsNot Nothing,
+                   Sub()
+                       Assert.Equal("ファイルの書き込みでエラーが発生しました。", TestHost.MessageText(TestHost.MessageBoxShown()))
+                       TestHost.MessageBoxShown().Close()
+                   End Sub)
+        host.Step_(Function() Dialog() Is Nothing AndAlso TestHost.MessageBoxShown() Is Nothing, Sub() Press(View(), Keys.F1))
+        host.Step_(Function() View() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))
+        host.Run()
+        Assert.Equal({"バイヤー別ＳＫＵ分析(SK5121)",
+                      "ﾊﾞｲﾔｰ,名称,売数,実売高,粗利率,粗利高,消化率,オフ率,ロス高,在庫数,在庫高,在庫回転,下代率,仕入数,仕入高(上代),",
+                      ",合計,8,7800,44.9,3500,38.9,2.5,200,11,6200,1.4,55.6,18,18000,",
+                      "12,鈴木,5,5000,50.0,2500,50.0,0.0,0,4,2000,0.8,50.0,8,8000,",
+                      "11,佐藤,3,2800,35.7,1000,30.0,6.7,200,7,4200,2.3,60.0,10,10000,"},
+                     File.ReadAllLines(strFile, Text.Encoding.GetEncoding("Shift_JIS")))
+        Assert.False(File.Exists(Path.Combine(strDir, "wrong.txt")))
+
+        ' The next start's dialog opens in the folder kept in the settings.
+        host = New TestHost
+        Start(host)
+        F12(host, "0", "99999")
+        Answer(Sub(dlg)
+                   Assert.Equal(strDir, dlg.InitialDirectory)
+                   CType(Dialog().CancelButton, Button).PerformClick()
+               End Sub, "キャンセルしました。")
+        host.Step_(Function() Dialog() Is Nothing, Sub() Press(View(), Keys.F1))
+        host.Step_(Function() View() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))
+        host.Run()
+    End Sub
+
 End Class

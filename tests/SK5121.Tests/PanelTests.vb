@@ -1,6 +1,6 @@
 Option Strict Off
 
-''' <summary>The key panel and header panel on the real forms.</summary>
+''' <summary>The key panel on the real forms.</summary>
 Public Class PanelTests
 
     ''' <summary>Clicks key intKey of a key panel, as the mouse does.</summary>
@@ -19,19 +19,12 @@ Public Class PanelTests
         host.Step_(Function() TestHost.Shown(Of T)() Is Nothing, Sub() Return)
     End Sub
 
-    ''' <summary>Answers the store picker that opens with the range dialog.</summary>
-    Friend Shared Sub PickAllStores(ByVal host As TestHost)
-        PickAll(Of Frm店舗選択)(host)
-    End Sub
-
-    Private Const Rows As String = "INSERT INTO SYSTM VALUES (1, 4, 31); INSERT INTO TENPO VALUES (1, 1, '本店', 1);"
-
     <Fact>
     Public Sub Click_EnabledKeyRaisesItsEvent_DisabledKeyNone()
-        TestHost.WriteSettings(TestHost.MakeDatabase(Rows))
+        TestHost.WriteSettings(TestHost.MakeDatabase(ViewTests.Rows))
         Dim lstKeys As New List(Of Integer)
         Dim host As New TestHost
-        PickAllStores(host)
+        PickAll(Of Frm店舗選択)(host)
         host.Step_(Function() True,
                    Sub()
                        AddHandler gFrmプリント範囲.CntFP.cntFkey_Down, Sub(e) lstKeys.Add(e)
@@ -40,6 +33,26 @@ Public Class PanelTests
                    End Sub)
         host.Run()
         Assert.Equal({1}, lstKeys)
+    End Sub
+
+    <Fact>
+    Public Sub Modes5And6_ShowTheMessageAndProgressTheFormSets()
+        TestHost.WriteSettings(TestHost.MakeDatabase(ViewTests.Rows))
+        Dim Shows = Sub(strMsg As String, intMax As Integer, intValue As Integer)
+                        Dim bar As ProgressBar = gFrmプリント範囲.CntFP.Controls.OfType(Of ProgressBar)().Single()
+                        Assert.Equal({strMsg, intMax, intValue}, {gFrmプリント範囲.CntFP.Controls.OfType(Of Label)().First().Text, bar.Maximum, bar.Value})
+                    End Sub
+        Dim host As New TestHost
+        ViewTests.Start(host)
+        host.Step_(Function() True,
+                   Sub()
+                       gFrmプリント範囲.txt日付From.Text = "2026/13/45"
+                       TestHost.PressKey(gFrmプリント範囲, Keys.F12)
+                       Shows("入力エラーがあります。訂正してから実行してください。", 20, 0)
+                   End Sub)
+        ViewTests.F12(host, "0", "99999")
+        host.Step_(Function() ViewTests.View() IsNot Nothing, Sub() Shows("", 7, 7))
+        ViewTests.Finish(host)
     End Sub
 
 End Class

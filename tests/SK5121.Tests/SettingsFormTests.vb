@@ -3,22 +3,26 @@ Option Strict Off
 ''' <summary>F17 設定: the printer chosen is saved in the screen-definition file and read back on the next start.</summary>
 Public Class SettingsFormTests
 
-    Private Const Rows As String = "INSERT INTO SYSTM VALUES (1, 4, 31); INSERT INTO TENPO VALUES (1, 1, '本店', 1);"
-
-    ''' <summary>Opens 設定 with the range dialog's F17 key, then answers it.</summary>
+    ''' <summary>Opens 設定 with the range dialog's F17 key; act answers it.</summary>
     Private Shared Sub Settings(ByVal host As TestHost, ByVal act As Action(Of FrmSK5121A_設定))
-        PanelTests.PickAllStores(host)
+        PanelTests.PickAll(Of Frm店舗選択)(host)
         host.Step_(Function() True, Sub() gFrmプリント範囲.BeginInvoke(Sub() PanelTests.ClickKey(gFrmプリント範囲.CntFP, 17)))
         host.Step_(Function() TestHost.Shown(Of FrmSK5121A_設定)() IsNot Nothing, Sub() act(TestHost.Shown(Of FrmSK5121A_設定)()))
     End Sub
 
-    Private Shared Function HeaderPrinter() As String
-        Return gFrmプリント範囲.CntHP.Controls(11).Text
-    End Function
+    ''' <summary>After 設定: header cell 11 and gstrPrinterNm hold strName; the program ends.</summary>
+    Private Shared Sub Shows(ByVal host As TestHost, ByVal strName As String)
+        host.Step_(Function() TestHost.Shown(Of FrmSK5121A_設定)() Is Nothing,
+                   Sub()
+                       Assert.Equal({strName, strName}, {gFrmプリント範囲.CntHP.Controls(11).Text, gstrPrinterNm})
+                       gFrmプリント範囲.Close()
+                   End Sub)
+        host.Run()
+    End Sub
 
     <Fact>
     Public Sub F17_SavesPrinterReadBackOnNextStart_CancelChangesNothing()
-        TestHost.WriteSettings(TestHost.MakeDatabase(Rows))
+        TestHost.WriteSettings(TestHost.MakeDatabase(ViewTests.Rows))
         Dim strDef As String = Path.Combine(TestHost.Dir, "INI", "SK5121_ﾊﾞｲﾔｰ別SKU分析.xml")
         Dim sjis As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
         Dim host As New TestHost
@@ -26,13 +30,7 @@ Public Class SettingsFormTests
                            frm.Controls.OfType(Of ComboBox)().Single().Text = "事務所プリンター"
                            CType(frm.AcceptButton, Button).PerformClick()
                        End Sub)
-        host.Step_(Function() TestHost.Shown(Of FrmSK5121A_設定)() Is Nothing,
-                   Sub()
-                       Assert.Equal("事務所プリンター", HeaderPrinter())
-                       Assert.Equal("事務所プリンター", gstrPrinterNm)
-                       gFrmプリント範囲.Close()
-                   End Sub)
-        host.Run()
+        Shows(host, "事務所プリンター")
         Dim strSaved As String = File.ReadAllText(strDef, sjis)
         Assert.Contains("<Xmlプリンター>事務所プリンター</Xmlプリンター>", strSaved)
         Assert.Contains("<Xmlタイトル>Dummy,", strSaved)
@@ -40,19 +38,12 @@ Public Class SettingsFormTests
         ' Next start: read back from the file; キャンセル leaves header, printer and file as they were.
         host = New TestHost
         Settings(host, Sub(frm)
-                           Assert.Equal("事務所プリンター", HeaderPrinter())
                            Dim cbo As ComboBox = frm.Controls.OfType(Of ComboBox)().Single()
-                           Assert.Equal("事務所プリンター", cbo.Text)
+                           Assert.Equal({"事務所プリンター", "事務所プリンター"}, {gFrmプリント範囲.CntHP.Controls(11).Text, cbo.Text})
                            cbo.Text = "別のプリンター"
                            CType(frm.CancelButton, Button).PerformClick()
                        End Sub)
-        host.Step_(Function() TestHost.Shown(Of FrmSK5121A_設定)() Is Nothing,
-                   Sub()
-                       Assert.Equal("事務所プリンター", HeaderPrinter())
-                       Assert.Equal("事務所プリンター", gstrPrinterNm)
-                       gFrmプリント範囲.Close()
-                   End Sub)
-        host.Run()
+        Shows(host, "事務所プリンター")
         Assert.Equal(strSaved, File.ReadAllText(strDef, sjis))
     End Sub
 

@@ -35,7 +35,7 @@ Namespace DataDynamics.ActiveReports
             Next
         End Sub
 
-        ''' <summary>Draws the page on g, whose world unit is 1/100 inch (a printer's page unit Display).</summary>
+        ''' <summary>Draws the page on g, whose world unit is 1/100 inch.</summary>
         Public Sub Draw(ByVal g As Graphics)
             For Each itm As PageItem In Items
                 With itm.Bounds
@@ -78,7 +78,7 @@ Namespace DataDynamics.ActiveReports
         ' PrinterName empty: the default printer
         Public ReadOnly Printer As New PrinterSettings
 
-        ''' <summary>Prints every page on the printer of Printer, on A4 when it has that paper.</summary>
+        ''' <summary>Prints every page on the printer of Printer (its page unit Display: 1/100 inch), on A4 when it has that paper.</summary>
         Public Sub Print()
             Dim intI As Integer = 0
             Using pd As New PrintDocument
@@ -87,8 +87,11 @@ Namespace DataDynamics.ActiveReports
                 For Each ps As PaperSize In Printer.PaperSizes
                     If ps.Kind = PaperKind.A4 Then pd.DefaultPageSettings.PaperSize = ps
                 Next
+                ' each page as a bitmap: libgdiplus (Mono) loses text drawn in a rectangle on a printer
                 AddHandler pd.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
-                                             Pages(intI).Draw(e.Graphics)
+                                             Using bmp As Bitmap = Pages(intI).ToBitmap(150)
+                                                 e.Graphics.DrawImage(bmp, New RectangleF(0, 0, Pages(intI).Width, Pages(intI).Height))
+                                             End Using
                                              intI += 1
                                              e.HasMorePages = intI < Pages.Count
                                          End Sub

@@ -17,8 +17,11 @@ Public Class ReportTests
         TestHost.WriteSettings(TestHost.MakeDatabase(sb.ToString()))
     End Sub
 
-    ''' <summary>Steps to the result view (every store picked, ベスト, 週, 売上額, F12), then act there.</summary>
-    Private Shared Function InResultView(ByVal act As Action) As TestHost
+    ' 結果画面を開いたときの印字ＮＯ
+    Private Shared mintSeq As Integer
+
+    ''' <summary>Steps to the result view (every store picked, ベスト, 週, 売上額, F12), then the key there.</summary>
+    Private Shared Function InResultView(ByVal key As Keys) As TestHost
         Dim host As New TestHost
         host.Step_(Function() TestHost.Shown(Of Frm店舗選択)() IsNot Nothing,
                    Sub()
@@ -33,7 +36,11 @@ Public Class ReportTests
                        Next
                        Press(gFrmプリント範囲, Keys.F12)
                    End Sub)
-        host.Step_(Function() TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)() IsNot Nothing, act)
+        host.Step_(Function() TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)() IsNot Nothing,
+                   Sub()
+                       mintSeq = gobjCommDB.mintPrintSEQ_999
+                       Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, key)
+                   End Sub)
         Return host
     End Function
 
@@ -87,23 +94,19 @@ Public Class ReportTests
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "sk5121_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strDir)
         Dim strPdf As String = Path.Combine(strDir, "report.pdf")
-        Dim intSeq As Integer
-        Dim host As TestHost = InResultView(Sub()
-                                                intSeq = gobjCommDB.mintPrintSEQ_999 Mod 999 + 1
-                                                Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F7)
-                                            End Sub)
+        Dim host As TestHost = InResultView(Keys.F7)
         host.Step_(Function() FileDialogShown() IsNot Nothing, Sub() SaveAs(FileDialogShown(), strPdf))
         host.Step_(Function() File.Exists(strPdf) AndAlso TestHost.Shown(Of mFrmRptPrintアイテム)() Is Nothing AndAlso FileDialogShown() Is Nothing,
                    Sub()
                        Assert.Equal(Msg(29), PanelMsg())
-                       Assert.Equal(intSeq, gobjCommDB.mintPrintSEQ_999)
+                       Assert.Equal(mintSeq Mod 999 + 1, gobjCommDB.mintPrintSEQ_999)
                        Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F7)
                    End Sub)
         host.Step_(Function() FileDialogShown() IsNot Nothing, Sub() CType(FileDialogShown().CancelButton, Button).PerformClick())
         host.Step_(Function() FileDialogShown() Is Nothing AndAlso PanelMsg() = Msg(21), Sub() Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F7))
         host.Step_(Function() FileDialogShown() IsNot Nothing, Sub() SaveAs(FileDialogShown(), Path.Combine(strDir, "report.txt")))
         host.Step_(Function() FileDialogShown() Is Nothing AndAlso PanelMsg() = Msg(23),
-                   Sub() Assert.Equal(intSeq, gobjCommDB.mintPrintSEQ_999))
+                   Sub() Assert.Equal(mintSeq Mod 999 + 1, gobjCommDB.mintPrintSEQ_999))
         EndRun(host)
 
         Assert.Equal({"report.pdf"}, Directory.GetFiles(strDir).Select(Function(f) Path.GetFileName(f)))
@@ -118,11 +121,7 @@ Public Class ReportTests
     <Fact>
     Public Sub F5_PreviewShowsTheReport_F1Returns()
         MakeDb(3)
-        Dim intSeq As Integer
-        Dim host As TestHost = InResultView(Sub()
-                                                intSeq = gobjCommDB.mintPrintSEQ_999
-                                                Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F5)
-                                            End Sub)
+        Dim host As TestHost = InResultView(Keys.F5)
         host.Step_(Function() Preview() IsNot Nothing,
                    Sub()
                        Dim frm As mFrmRptPrintアイテム = Preview()
@@ -132,7 +131,7 @@ Public Class ReportTests
                        Dim pg As Page = frm.Viewer1.Document.Pages(0)
                        Assert.Equal({"バイヤー別ＳＫＵ分析"}, Texts(pg, "txtHead"))
                        Assert.Equal({"SK5121"}, Texts(pg, "txtPGMID"))
-                       Assert.Equal({CStr(intSeq Mod 999 + 1)}, Texts(pg, "txtSEQ"))
+                       Assert.Equal({CStr(mintSeq Mod 999 + 1)}, Texts(pg, "txtSEQ"))
                        Assert.Equal({"1", "1"}, Texts(pg, "txtPage").Concat(Texts(pg, "txtTotalPage")))
                        Assert.Equal({"本店"}, Texts(pg, "txtTenpo"))
                        Assert.Equal({"ベスト／売上額"}, Texts(pg, "txt表示順"))
@@ -148,14 +147,14 @@ Public Class ReportTests
                        Press(frm, Keys.F1)
                    End Sub)
         ' Only shown: the print number is not used up
-        host.Step_(Function() TestHost.Shown(Of mFrmRptPrintアイテム)() Is Nothing, Sub() Assert.Equal(intSeq, gobjCommDB.mintPrintSEQ_999))
+        host.Step_(Function() TestHost.Shown(Of mFrmRptPrintアイテム)() Is Nothing, Sub() Assert.Equal(mintSeq, gobjCommDB.mintPrintSEQ_999))
         EndRun(host)
     End Sub
 
     <Fact>
     Public Sub F5_MoreBuyersThanAPage_TwoPages()
         MakeDb(45)
-        Dim host As TestHost = InResultView(Sub() Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F5))
+        Dim host As TestHost = InResultView(Keys.F5)
         host.Step_(Function() Preview() IsNot Nothing,
                    Sub()
                        Dim frm As mFrmRptPrintアイテム = Preview()
@@ -182,20 +181,15 @@ Public Class ReportTests
     Public Sub F6_PrintsAtOnceOrSaysWhyNot_AndDoesNotHang()
         MakeDb(3)
         Dim strBox As String = Nothing
-        Dim intSeq As Integer
-        Dim host As TestHost = InResultView(Sub()
-                                                intSeq = gobjCommDB.mintPrintSEQ_999
-                                                Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F6)
-                                            End Sub)
+        Dim host As TestHost = InResultView(Keys.F6)
         host.Step_(Function() TestHost.MessageBoxShown() IsNot Nothing OrElse PanelMsg() = Msg(25),
                    Sub()
-                       Dim box As Form = TestHost.MessageBoxShown()
-                       If box Is Nothing Then Exit Sub
-                       strBox = TestHost.MessageText(box)
-                       box.Close()
+                       If TestHost.MessageBoxShown() Is Nothing Then Exit Sub
+                       strBox = TestHost.MessageText(TestHost.MessageBoxShown())
+                       TestHost.MessageBoxShown().Close()
                    End Sub)
         host.Step_(Function() TestHost.Shown(Of mFrmRptPrintアイテム)() Is Nothing AndAlso PanelMsg() = Msg(25),
-                   Sub() Assert.Equal(If(strBox Is Nothing, intSeq Mod 999 + 1, intSeq), gobjCommDB.mintPrintSEQ_999))
+                   Sub() Assert.Equal(If(strBox Is Nothing, mintSeq Mod 999 + 1, mintSeq), gobjCommDB.mintPrintSEQ_999))
         EndRun(host)
         Console.WriteLine("F6: " & If(strBox, "printed"))
     End Sub

@@ -97,11 +97,6 @@ Public Class TestHost
         ResetProgram()
         Dim thr As New Thread(Sub()
                                   Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
-                                  ' Mono posts every WindowsFormsSynchronizationContext callback to one control, made on the first UI thread: make it on this one
-                                  Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(WindowsFormsSynchronizationContext).TypeHandle)
-                                  Dim ctlInvoke As New Control
-                                  ctlInvoke.CreateControl()
-                                  GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, ctlInvoke)
                                   mTimer = New System.Windows.Forms.Timer With {.Interval = 100}
                                   AddHandler mTimer.Tick, AddressOf Tick
                                   mTimer.Start()

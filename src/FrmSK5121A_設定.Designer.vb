@@ -47,7 +47,7 @@ Partial Class FrmSK5121A_設定
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FrmSK5121A_設定"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "設定"
         Me.ResumeLayout(False)
     End Sub

@@ -72,6 +72,8 @@ Public Class ViewTests
                    Sub()
                        Assert.Equal("12 鈴木 5|11 佐藤 3", Grid(View().dgvMAIN))
                        Assert.Equal("合計 8 7,800", Grid(View().dgvTotal))
+                       Dim st As DataGridViewCellStyle = View().dgvTotal.Rows(0).Cells(0).InheritedStyle
+                       Assert.NotEqual(st.SelectionBackColor.ToArgb(), st.SelectionForeColor.ToArgb()) ' 合計 readable when selected
                        Press(View(), Keys.F1)
                    End Sub)
         F12(host, "11", "11")

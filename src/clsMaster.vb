@@ -23,10 +23,16 @@ Public Class clsMaster
         Return fncDataTable_Fill(dtb, "SELECT CD, NM FROM " & mstrTable & " WHERE KAISYA = :kaisya ORDER BY CD")
     End Function
 
-    Protected Function fncDataTable_Fill(ByVal dtb As DataTable, ByVal strSQL As String) As Boolean
+    ''' <summary>
+    ''' strSQL の結果を dtb へ読み込む。:kaisya のほかのパラメータは 名前, 値 の順に渡す。
+    ''' </summary>
+    Protected Function fncDataTable_Fill(ByVal dtb As DataTable, ByVal strSQL As String, ByVal ParamArray objPrm() As Object) As Boolean
         Try
             Dim cmd As New OracleCommand(strSQL, mcnnMate)
             cmd.Parameters.AddWithValue(":kaisya", mintKAISYA)
+            For intI As Integer = 0 To UBound(objPrm) - 1 Step 2
+                cmd.Parameters.AddWithValue(objPrm(intI), objPrm(intI + 1))
+            Next
             Dim dap As New OracleDataAdapter(cmd)
             dap.Fill(dtb)
             Return True

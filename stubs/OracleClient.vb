@@ -7,7 +7,6 @@ Imports Mono.Data.Sqlite
 Namespace System.Data.OracleClient
 
     Public Class OracleConnection
-        Implements IDisposable
 
         Public ConnectionString As String = ""
         Friend mcnnSqlite As SqliteConnection
@@ -46,30 +45,10 @@ Namespace System.Data.OracleClient
         Public Sub Close()
             If mcnnSqlite IsNot Nothing Then mcnnSqlite.Close()
         End Sub
-
-        Public Function BeginTransaction() As OracleTransaction
-            Return New OracleTransaction(mcnnSqlite.BeginTransaction())
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
+    ''' <summary>Declared by the program only.</summary>
     Public Class OracleTransaction
-        Friend mtrnSqlite As SqliteTransaction
-
-        Friend Sub New(ByVal trn As SqliteTransaction)
-            mtrnSqlite = trn
-        End Sub
-
-        Public Sub Commit()
-            mtrnSqlite.Commit()
-        End Sub
-
-        Public Sub Rollback()
-            mtrnSqlite.Rollback()
-        End Sub
     End Class
 
     Public Class OracleParameterCollection
@@ -81,7 +60,6 @@ Namespace System.Data.OracleClient
     End Class
 
     Public Class OracleCommand
-        Implements IDisposable
 
         Public CommandText As String = ""
         Public Connection As OracleConnection
@@ -106,21 +84,9 @@ Namespace System.Data.OracleClient
         Public Function ExecuteReader() As OracleDataReader
             Return New OracleDataReader(MakeCommand().ExecuteReader())
         End Function
-
-        Public Function ExecuteNonQuery() As Integer
-            Return MakeCommand().ExecuteNonQuery()
-        End Function
-
-        Public Function ExecuteScalar() As Object
-            Return MakeCommand().ExecuteScalar()
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class OracleDataReader
-        Implements IDisposable
 
         Private mdrd As SqliteDataReader
 
@@ -140,10 +106,6 @@ Namespace System.Data.OracleClient
 
         Public Sub Close()
             mdrd.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
     End Class
 

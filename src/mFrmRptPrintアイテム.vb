@@ -52,7 +52,7 @@ Public Class mFrmRptPrintアイテム
                 CntFP.mcntFPcolFColor(F印刷) = gcolF即印字
                 CntFP.cntsubFP_Disp(1)
             Case 2      '即印刷
-                sub印刷()
+                Fnc印刷()
                 Me.Close()
             Case 3      'ＰＤＦ
                 Dim objPdf As New DataDynamics.ActiveReports.Export.Pdf.PdfExport
@@ -72,7 +72,7 @@ Public Class mFrmRptPrintアイテム
                 If gobjCommDB.FncGET_MSG(24, 24) = True Then CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
                 CntFP.cntsubFP_Disp(5)
                 CntFP.Refresh()
-                If sub印刷() Then
+                If Fnc印刷() Then
                     '印刷完了メッセージ
                     If gobjCommDB.FncGET_MSG(25, 25) = True Then CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
                     CntFP.cntsubFP_Disp(5)
@@ -83,7 +83,7 @@ Public Class mFrmRptPrintアイテム
     ''' <summary>
     ''' 設定のプリンター（gstrPrinterNm、空なら既定のプリンター）へ印刷する。できなければメッセージを出して False。
     ''' </summary>
-    Private Function sub印刷() As Boolean
+    Private Function Fnc印刷() As Boolean
         Try
             If gstrPrinterNm <> "" Then mrptOut.Document.Printer.PrinterName = gstrPrinterNm
             mrptOut.Document.Print()

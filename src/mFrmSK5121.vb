@@ -106,6 +106,8 @@ Public Class mFrmSK5121
         gobjBunpai = Nothing
         gFrmMs_Get = Nothing
         gFrm集計明細 = Nothing
+        ' 閉じたダイアログも破棄する（Mono の終了時ファイナライザで GDI+ 終了後に描画されないように）
+        gFrmプリント範囲.Dispose()
         gFrmプリント範囲 = Nothing
 
 

@@ -151,8 +151,8 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
 
         Dim frmPrintOut As New mFrmRptPrintアイテム
 
-        ' A new print form is created for every key, even ones that do not print. The cursor is
-        ' put back at the end of the handler.
+        ' A new print form is created for every key, even ones that do not print, and disposed
+        ' when done. The cursor is put back at the end of the handler.
         Me.Cursor = Cursors.WaitCursor
         Select Case e
             Case F終了
@@ -163,6 +163,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 ' F6, 3 for F7.
                 gintPrintType = 1
                 frmPrintOut.ShowDialog()
+                frmPrintOut.Dispose()
                 frmPrintOut = Nothing
             Case F即印刷
                 '印刷中メッセージ
@@ -174,6 +175,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 CntFP.Refresh()
                 gintPrintType = 2
                 frmPrintOut.ShowDialog()
+                frmPrintOut.Dispose()
                 frmPrintOut = Nothing
                 '印刷完了メッセージ CntFP.mcntFPstrMsg
                 With gobjCommDB
@@ -195,6 +197,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 If subPDFアイテム_Out() = 0 Then
                     gintPrintType = 3
                     frmPrintOut.ShowDialog()
+                    frmPrintOut.Dispose()
                     frmPrintOut = Nothing
                 End If
 
@@ -202,6 +205,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 subCSVアイテム書出処理()
 
         End Select
+        If frmPrintOut IsNot Nothing Then frmPrintOut.Dispose()
         dgvMAIN.Focus()
         Me.Cursor = Cursors.Default
         e = 0

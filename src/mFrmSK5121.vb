@@ -1885,11 +1885,11 @@ Public Class mFrmSK5121
             Row("U_SORIR") = CDec(Row("U_SORI")) / CDec(Row("U_URKEI")) * 100
         End If
         '消化率
-        If CDec(Row("S_KOSU")) <= 0 Or CDec(Row("Z_KOSU")) <= 0 Then
+        If CDec(Row("S_KOSU")) <= 0 Or CDec(Row("Z_KOSU")) < 0 Then
         Else
             ' Sell-through is the share of purchased quantity no longer in stock. E.g. 200 bought
-            ' and 50 left give (200 - 50) / 200 * 100 = 75. When stock is zero or negative the
-            ' rate stays 0, not 100.
+            ' and 50 left give (200 - 50) / 200 * 100 = 75, and none left gives 100. When stock is
+            ' negative the rate stays 0.
             Row("SYOUKA") = ((CDec(Row("S_KOSU")) - CDec(Row("Z_KOSU"))) / CDec(Row("S_KOSU"))) * 100
         End If
         'OFF額 

@@ -4,7 +4,8 @@ Imports Mono.Data.Sqlite
 ''' <summary>F12 実行 (range dialog, aggregation dialog, host) on the test's own rows; the date manager.</summary>
 Public Class AggregationTests
 
-    ' Products in stores 1–3: JAN, department, season, buyer, store-in date. Buyer 13 sells nothing.
+    ' Products in stores 1–3: JAN, department, season, buyer, store-in date. Buyer 13 sells nothing;
+    ' buyer 12 has no stock left in stores 1, 2 (sell-through 100).
     Private Shared ReadOnly Prod(,) As Long = {{1, 1, 1, 11, 20260901}, {2, 1, 2, 12, 20261001}, {3, 2, 1, 11, 20261001}, {4, 1, 1, 13, 20261001}}
 
     ''' <summary>A movement: table, store, date, JAN, KBN, quantity; cost, price, discount.</summary>
@@ -20,7 +21,7 @@ Public Class AggregationTests
             New Mv With {.T = t, .S = s, .D = d, .J = j, .K = k, .Q = q, .DK = q * 600 * j, .UK = q * 1000 * j, .NB = If(t = "URTZM", q * 50 * s, 0)})
         For s As Long = 1 To 3
             For j As Long = 1 To 4
-                add("ZAITZ", s, 20261031, j, 0, 20 + s + j)
+                add("ZAITZ", s, 20261031, j, 0, If(j = 2, 3, 20 + s + j))
                 add("SITZM", s, 20261105, j, 0, 5 + j)
                 add("SITZM", s, 20261125, j, 0, 3)
                 add("IDOTZ", s, 20261110, j, {7, 8, 9, 10, 12}((s + j) Mod 5), If(j = 2, -1, 2) * s)
@@ -66,7 +67,7 @@ Public Class AggregationTests
             {"Z_KOSU", z.Sum(Function(r) r.Q)}, {"Z_DKEI", z.Sum(Function(r) r.DK)}, {"Z_UKEI", z.Sum(Function(r) r.UK)}}
         e("U_SORI") = e("U_URKEI") - e("U_DKEI")
         e("U_SORIR") = If(e("U_URKEI") > 0 And e("U_SORI") > 0, e("U_SORI") / e("U_URKEI") * 100, 0)
-        e("SYOUKA") = If(e("S_KOSU") > 0 And e("Z_KOSU") > 0, (e("S_KOSU") - e("Z_KOSU")) / e("S_KOSU") * 100, 0)
+        e("SYOUKA") = If(e("S_KOSU") > 0 And e("Z_KOSU") >= 0, (e("S_KOSU") - e("Z_KOSU")) / e("S_KOSU") * 100, 0)
         e("U_OFF") = e("U_UKEI") - e("U_URKEI")
         e("U_OFFR") = If(e("U_UKEI") > 0 And e("U_OFF") > 0, e("U_OFF") / e("U_UKEI") * 100, 0)
         e("KAITEN") = If(e("U_KOSU") > 0 And e("Z_KOSU") > 0, e("Z_KOSU") / e("U_KOSU") * intDays, 0)
@@ -168,6 +169,7 @@ Public Class AggregationTests
                   End Sub,
             Sub()
                 Assert.Equal({12L}, Buyers())
+                Assert.Equal({0D, 100D}, {CDec(gdtbMain.Rows(0)("Z_KOSU")), CDec(gdtbMain.Rows(0)("SYOUKA"))})
                 AssertRows(20261118, 20261118, 1)
                 AssertRow(Expect({12L}, 20261118, 20261118, 1), gdtbTotal.Rows(0))
             End Sub)

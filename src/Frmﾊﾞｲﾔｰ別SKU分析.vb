@@ -12,7 +12,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
     Private Const FＰＤＦ As Integer = 7
     Private Const FＣＳＶ As Integer = 8
 
-    Private Sub Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub Frmﾊﾞｲﾔｰ別SKU分析_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F1 To Keys.F24    'F1～F24
                 ' Keys.F1 to Keys.F24 are consecutive values, so subtracting Keys.F1 and adding 1
@@ -24,7 +24,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         End Select
     End Sub
 
-    Private Sub Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Frmﾊﾞｲﾔｰ別SKU分析_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim ACT(0) As GrapeCity.Win.ElTabelle.MKeyAction
 
         '-----------------------
@@ -41,7 +41,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
 
     End Sub
 
-    Private Sub Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub Frmﾊﾞｲﾔｰ別SKU分析_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         '初期処理
         Me.Text = gstrPGMID & " " & gHeaderTitle
         '**********************************************************
@@ -221,8 +221,8 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
     End Sub
 
     Private Sub subCSVアイテム書出処理()
-        ' The title is read from header cell 0 of gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, not from this form's CntHP.
-        Dim w_strTitle As String = gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntHP.mcntHP_NAME(0)
+        ' The title is read from header cell 0 of gFrmﾊﾞｲﾔｰ別SKU分析, the instance that sub表示実行 shows.
+        Dim w_strTitle As String = gFrmﾊﾞｲﾔｰ別SKU分析.CntHP.mcntHP_NAME(0)
         '*********************
         'CSV書き込み中　ｽﾃｰﾀｽ表示 
         '*********************
@@ -453,7 +453,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
     ''' </summary>
     Private Function subPDFアイテム_Out() As Integer
 
-        Dim w_strTitle As String = gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntHP.mcntHP_NAME(0)
+        Dim w_strTitle As String = gFrmﾊﾞｲﾔｰ別SKU分析.CntHP.mcntHP_NAME(0)
 
         ' The PDF choice reuses the CSV file-selection fields of gobjCommDB.
         gobjCommDB.mstrCSV_Write_Title = w_strTitle & "ＰＤＦ書出し"

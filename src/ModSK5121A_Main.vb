@@ -150,7 +150,7 @@ Public Module ModSK5121A_Main
     Public gFrmMs_Get As New clsMaster("")
     Public gFrm集計明細 As New Frm集計明細
     Public gFrmプリント範囲 As New Frmプリント範囲
-    Public gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番 As New Frmﾊﾞｲﾔｰ別SKU分析
+    Public gFrmﾊﾞｲﾔｰ別SKU分析 As New Frmﾊﾞｲﾔｰ別SKU分析
     Public gcntFP As cntFkeyPanel.cntFkeyPanel
 #End Region
 

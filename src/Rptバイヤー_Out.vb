@@ -196,7 +196,7 @@ Public Class Rptバイヤー_Out
     ''' DataInitialize runs once before the first FetchData. The unbound fields must be added here
     ''' before FetchData can assign their values.
     ''' </summary>
-    Private Sub Rptアイテム_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub Rptバイヤー_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
         ' フィールドの設定
         Me.Fields.Add("PGMID")
         Me.Fields.Add("VER")
@@ -221,9 +221,9 @@ Public Class Rptバイヤー_Out
         Me.Fields.Add("S_KOSU")
         Me.Fields.Add("S_UKEI")
 
-        ' The title is read from gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, so that form object must exist when the report
+        ' The title is read from gFrmﾊﾞｲﾔｰ別SKU分析, so that form object must exist when the report
         ' starts.
-        Me.Fields("TITLE").Value = gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntHP.mcntHP_NAME(0)
+        Me.Fields("TITLE").Value = gFrmﾊﾞｲﾔｰ別SKU分析.CntHP.mcntHP_NAME(0)
 
         ' 画面のPG-ID、バージョン№の設定
         Me.Fields("PGMID").Value = gstrPGMID
@@ -241,7 +241,7 @@ Public Class Rptバイヤー_Out
         ' プログレスバーを明細の件数分に設定
         gcntFP.mcntFPintPbar(0) = mintDitailMax
     End Sub
-    Private Sub Rptアイテム_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub Rptバイヤー_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         ' 定数宣言
         Dim mobjParm(0) As Object
         Dim mintI2 As Integer = 0

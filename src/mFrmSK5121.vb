@@ -1357,7 +1357,7 @@ Public Class mFrmSK5121
         intCode = 0
 
         If gdtbMain.Rows.Count > 0 Then
-            gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.ShowDialog()
+            gFrmﾊﾞｲﾔｰ別SKU分析.ShowDialog()
         End If
 
         With gFrmプリント範囲

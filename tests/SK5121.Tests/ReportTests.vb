@@ -39,7 +39,7 @@ Public Class ReportTests
         host.Step_(Function() TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)() IsNot Nothing,
                    Sub()
                        mintSeq = gobjCommDB.mintPrintSEQ_999
-                       Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, key)
+                       Press(gFrmﾊﾞｲﾔｰ別SKU分析, key)
                    End Sub)
         Return host
     End Function
@@ -47,7 +47,7 @@ Public Class ReportTests
     ''' <summary>Back from the result view, out of the program.</summary>
     Private Shared Sub EndRun(ByVal host As TestHost)
         host.Step_(Function() TestHost.Shown(Of mFrmRptPrintアイテム)() Is Nothing AndAlso TestHost.MessageBoxShown() Is Nothing,
-                   Sub() Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F1))
+                   Sub() Press(gFrmﾊﾞｲﾔｰ別SKU分析, Keys.F1))
         host.Step_(Function() TestHost.Shown(Of Frmﾊﾞｲﾔｰ別SKU分析)() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))
         host.Run(120)
     End Sub
@@ -63,7 +63,7 @@ Public Class ReportTests
     End Function
 
     Private Shared Function PanelMsg() As String
-        Return gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntFP.mcntFPstrMsg
+        Return gFrmﾊﾞｲﾔｰ別SKU分析.CntFP.mcntFPstrMsg
     End Function
 
     Private Shared Function Preview() As mFrmRptPrintアイテム
@@ -100,10 +100,10 @@ Public Class ReportTests
                    Sub()
                        Assert.Equal(Msg(29), PanelMsg())
                        Assert.Equal(mintSeq Mod 999 + 1, gobjCommDB.mintPrintSEQ_999)
-                       Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F7)
+                       Press(gFrmﾊﾞｲﾔｰ別SKU分析, Keys.F7)
                    End Sub)
         host.Step_(Function() FileDialogShown() IsNot Nothing, Sub() CType(FileDialogShown().CancelButton, Button).PerformClick())
-        host.Step_(Function() FileDialogShown() Is Nothing AndAlso PanelMsg() = Msg(21), Sub() Press(gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番, Keys.F7))
+        host.Step_(Function() FileDialogShown() Is Nothing AndAlso PanelMsg() = Msg(21), Sub() Press(gFrmﾊﾞｲﾔｰ別SKU分析, Keys.F7))
         host.Step_(Function() FileDialogShown() IsNot Nothing, Sub() SaveAs(FileDialogShown(), Path.Combine(strDir, "report.txt")))
         host.Step_(Function() FileDialogShown() Is Nothing AndAlso PanelMsg() = Msg(23),
                    Sub() Assert.Equal(mintSeq Mod 999 + 1, gobjCommDB.mintPrintSEQ_999))

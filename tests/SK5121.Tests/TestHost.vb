@@ -78,7 +78,7 @@ Public Class TestHost
         gFrmMs_Get = New clsMaster("")
         gFrm集計明細 = New Frm集計明細
         gFrmプリント範囲 = New Frmプリント範囲
-        gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番 = New Frmﾊﾞｲﾔｰ別SKU分析
+        gFrmﾊﾞｲﾔｰ別SKU分析 = New Frmﾊﾞｲﾔｰ別SKU分析
         gdtbMain = New DataTable : gdtbTotal = New DataTable : gdtbWork = New DataTable
         gdtbTenpo = New DataTable : gdtbTanto = New DataTable : gdtbsname = New DataTable
         ReDim gudt項目Data(23) : ReDim gudtチェックボックス項目Data(2) : ReDim gudtラジオボックス項目Data(3)

@@ -129,7 +129,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         CntFP.mcntFPcolFColor(8) = gcolFＣＳＶ
 
         'ファンクション表示
-        CntFP.cntsubFP_Disp(F終了)
+        CntFP.cntsubFP_Disp(1)
         ' Reads the season range from gFrmプリント範囲. Both text boxes must hold integer text, or CInt
         ' throws.
         sub画面初期化()
@@ -170,7 +170,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 With gobjCommDB
                     If .FncGET_MSG(24, 24) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
                 ' Refresh repaints the message before the modal print form blocks this thread.
                 CntFP.Refresh()
                 gintPrintType = 2
@@ -181,7 +181,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 With gobjCommDB
                     If .FncGET_MSG(25, 25) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
                 CntFP.Refresh()
 
             Case FＰＤＦ
@@ -189,7 +189,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 With gobjCommDB
                     If .FncGET_MSG(28, 28) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
 
 
                 ' The print form opens only when a file was chosen. Every other status has already
@@ -229,7 +229,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         With gobjCommDB
             If .FncGET_MSG(26, 26) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
         End With
-        CntFP.cntsubFP_Disp(F印刷)
+        CntFP.cntsubFP_Disp(5)
         '*********************
         'CSV出力　共通処理
         '*********************
@@ -264,7 +264,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                     With gobjCommDB
                         If .FncGET_MSG(27, 27) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
                     End With
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
                     ' The folder is remembered only after the head, title and all data lines were
                     ' written.
                     gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path
@@ -275,19 +275,19 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
             With gobjCommDB
                 If .FncGET_MSG(21, 21) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         ElseIf w_intCSV_WriteStatus = 2 Then
             'ファイルチェックエラー
             With gobjCommDB
                 If .FncGET_MSG(22, 22) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         Else
             ''CSVファイルの書き込みエラー
             With gobjCommDB
                 If .FncGET_MSG(20, 20) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         End If
     End Sub
 
@@ -479,26 +479,26 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
                 ' The finish message is set before the print form runs.
                 If .FncGET_MSG(29, 29) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         ElseIf w_intCSV_WriteStatus = 1 Then
             'キャンセル
             With gobjCommDB
                 If .FncGET_MSG(21, 21) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         ElseIf w_intCSV_WriteStatus = 2 Then
             'ファイルチェックエラー
             With gobjCommDB
                 ' A file check error shows message 23 here, while the CSV path uses 22.
                 If .FncGET_MSG(23, 23) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         Else
             ''CSVファイルの書き込みエラー
             With gobjCommDB
                 If .FncGET_MSG(20, 20) = True Then CntFP.mcntFPstrMsg = .mstrMsg_1
             End With
-            CntFP.cntsubFP_Disp(F印刷)
+            CntFP.cntsubFP_Disp(5)
         End If
         Return w_intCSV_WriteStatus
     End Function

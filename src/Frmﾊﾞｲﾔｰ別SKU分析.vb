@@ -25,7 +25,6 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
     End Sub
 
     Private Sub Frmﾊﾞｲﾔｰ別SKU分析_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim ACT(0) As GrapeCity.Win.ElTabelle.MKeyAction
 
         '-----------------------
         '   メイン処理   
@@ -249,9 +248,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         '        ファイル名取得
         gobjCommDB.pfcCSV_Write_Main()
-        Dim w_strFileName As String
         Dim w_intCSV_WriteStatus As Integer
-        w_strFileName = gobjCommDB.mstrCSV_Write_File_Name
         w_intCSV_WriteStatus = gobjCommDB.mintCSV_Write_Status
         ' Only status 0 goes on to write. 1 is cancel, 2 is a file check error, and anything else
         ' is a write error.
@@ -312,11 +309,9 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         ' box, and the caller skips the data lines.
         If fncCSV_Write_Head = False Then
             'CSVファイルの書き込みエラー
-            Dim objCommDB As clsCommDB.mclsCommDB = gobjCommDB
-            With objCommDB
+            With gobjCommDB
                 If .FncGET_MSG(20, 20) = True Then MsgBox(.mstrMsg_1)
             End With
-            objCommDB = Nothing
         End If
 
     End Function
@@ -469,9 +464,7 @@ Public Class Frmﾊﾞｲﾔｰ別SKU分析
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         'ファイル名取得
         gobjCommDB.pfcCSV_Write_Main()
-        Dim w_strFileName As String
         Dim w_intCSV_WriteStatus As Integer
-        w_strFileName = gobjCommDB.mstrCSV_Write_File_Name
         w_intCSV_WriteStatus = gobjCommDB.mintCSV_Write_Status
         If w_intCSV_WriteStatus = 0 Then
             '書出終了メッセージ表示

@@ -242,10 +242,6 @@ Public Class Rptバイヤー_Out
         gcntFP.mcntFPintPbar(0) = mintDitailMax
     End Sub
     Private Sub Rptバイヤー_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
-        ' 定数宣言
-        Dim mobjParm(0) As Object
-        Dim mintI2 As Integer = 0
-
         ' 明細の件数分、処理を繰り返す
         If mintI > mintDitailMax - 1 Then
             eArgs.EOF = True        ' 処理終了
@@ -329,8 +325,6 @@ Public Class Rptバイヤー_Out
     ''' choices when the report starts.
     ''' </summary>
     Private Sub subHeader編集()
-        ' 定数宣言
-        Dim objParm(0) As Object
         ' This local mintI shadows the class field of the same name, so setting it to 1 below
         ' leaves the row counter used by FetchData untouched. Without this Dim the first fetch
         ' would start at row 1 and row 0 would never print.
@@ -342,10 +336,10 @@ Public Class Rptバイヤー_Out
         txtTenpo.Text = gFrmプリント範囲.lbl店舗NmFrom.Text.TrimEnd()
 
         '１．２）季節From
-        txtｼｰｽﾞﾝFrom.Text = CType(gFrmプリント範囲.txt季節From, TextBox).Text.TrimEnd()
+        txtｼｰｽﾞﾝFrom.Text = gFrmプリント範囲.txt季節From.Text.TrimEnd()
 
         '１．３）季節To
-        txtｼｰｽﾞﾝTo.Text = CType(gFrmプリント範囲.txt季節To, TextBox).Text.TrimEnd()
+        txtｼｰｽﾞﾝTo.Text = gFrmプリント範囲.txt季節To.Text.TrimEnd()
 
         '2.1）表示順(1row目)
         If gFrmプリント範囲.rbn1_1.Checked = True Then
@@ -380,13 +374,13 @@ Public Class Rptバイヤー_Out
 
         '2.4)事業年月日
 
-        lblMDate.Text = CType(gFrmプリント範囲.txt日付From, TextBox).Text
+        lblMDate.Text = gFrmプリント範囲.txt日付From.Text
 
         '2.5)期間
-        lblSdateS.Text = CType(gFrmプリント範囲.txt年月日From, TextBox).Text
+        lblSdateS.Text = gFrmプリント範囲.txt年月日From.Text
         ' The date texts are copied as entered, without the TrimEnd applied to the other header
         ' fields.
-        lblSdateE.Text = CType(gFrmプリント範囲.txt年月日To, TextBox).Text
+        lblSdateE.Text = gFrmプリント範囲.txt年月日To.Text
 
         ' 2009/12/03   Grid-Band化対応
         '２．最左列ヘッダー設定

@@ -1352,10 +1352,6 @@ Public Class mFrmSK5121
     ''' </summary>
     Private Sub sub表示実行()
 
-        Dim intCode As Long
-
-        intCode = 0
-
         If gdtbMain.Rows.Count > 0 Then
             gFrmﾊﾞｲﾔｰ別SKU分析.ShowDialog()
         End If
@@ -1441,7 +1437,6 @@ Public Class mFrmSK5121
 
         Dim RowNew As DataRow
         RowNew = gdtbMain.NewRow()
-        RowNew = gdtbMain.NewRow()
         RowNew("TANTO") = gItemData.lngTANTO
         RowNew("TNM") = FncTANTO_Nm_Get(gItemData.lngTANTO)
 
@@ -1466,8 +1461,6 @@ Public Class mFrmSK5121
     ''' same amounts.
     ''' </summary>
     Private Sub subMain_UpDate(ByVal intType As Integer, ByVal RowFind As DataRow, ByVal dROW As DataRow)
-
-        Dim strKEY(0) As Object
 
         Select Case intType
             Case 1
@@ -1872,9 +1865,6 @@ Public Class mFrmSK5121
 
     End Sub
     Private Sub subgdtbMain_Data_Set_Sub(ByRef Row As DataRow)
-
-        Dim curSyouka As Decimal = Nothing
-        Dim curOffKi As Decimal = Nothing
 
         ' Gross margin is actual sales minus cost. E.g. U_URKEI 10000 and U_DKEI 6000 give U_SORI
         ' 4000 and U_SORIR 40. When sales or margin is zero or negative, the rate keeps its

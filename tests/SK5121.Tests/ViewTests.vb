@@ -40,9 +40,9 @@ Public Class ViewTests
         PanelTests.PickAll(Of Frm部門選択)(host)
     End Sub
 
-    ''' <summary>Base date 2026/11/18, buyers strFrom–strTo, F12.</summary>
+    ''' <summary>Base date 2026/11/18, buyers strFrom–strTo, F12 (once the result view's modal loop has ended).</summary>
     Friend Shared Sub F12(ByVal host As TestHost, ByVal strFrom As String, ByVal strTo As String)
-        host.Step_(Function() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Visible) Is gFrmプリント範囲,
+        host.Step_(Function() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Visible) Is gFrmプリント範囲 AndAlso Not gFrmﾊﾞｲﾔｰ別SKU分析.Modal,
                    Sub()
                        gFrmプリント範囲.txt日付From.Text = "2026/11/18"
                        gFrmプリント範囲.txt担当者From.Text = strFrom
@@ -54,7 +54,7 @@ Public Class ViewTests
     ''' <summary>F1 in the view, F1 in the range dialog, and run.</summary>
     Friend Shared Sub Finish(ByVal host As TestHost)
         host.Step_(Function() View() IsNot Nothing AndAlso Dialog() Is Nothing, Sub() Press(View(), Keys.F1))
-        host.Step_(Function() View() Is Nothing, Sub() Press(gFrmプリント範囲, Keys.F1))
+        host.Step_(Function() View() Is Nothing AndAlso Not gFrmﾊﾞｲﾔｰ別SKU分析.Modal, Sub() Press(gFrmプリント範囲, Keys.F1))
         host.Run()
     End Sub
 
